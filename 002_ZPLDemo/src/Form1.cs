@@ -127,7 +127,7 @@ namespace ZPLDemo
         /// Each RFID routine targets the "HT300" model, not the button's "HM-T300 PRO". Unlike the
         /// button, it shows a message when the handle can't be created.
         /// </summary>
-        private void RFIDTEXT_HL()
+        private void RFIDTEXT_HL(object sender, EventArgs e)
         {
             int iRet;
           
@@ -154,7 +154,7 @@ namespace ZPLDemo
             iRet = zpl_dll.PrinterDestroy(obj.printer);
         }
              
-        private void RFIDTEXT_HR()
+        private void RFIDTEXT_HR(object sender, EventArgs e)
         {
             string str = "start";
             string str001 = "end";
@@ -186,7 +186,7 @@ namespace ZPLDemo
             iRet = zpl_dll.PrinterDestroy(obj.printer);
         }
        
-        private void RFIDTEXT_RB()
+        private void RFIDTEXT_RB(object sender, EventArgs e)
         {
             int iRet;
             zpl_dll obj = new zpl_dll();
@@ -221,7 +221,7 @@ namespace ZPLDemo
             iRet = zpl_dll.PortClose(obj.printer);
             iRet = zpl_dll.PrinterDestroy(obj.printer);
         }
-        private void RFIDTEXT_RR()
+        private void RFIDTEXT_RR(object sender, EventArgs e)
         {
             int iRet;
             zpl_dll obj = new zpl_dll();
@@ -253,7 +253,7 @@ namespace ZPLDemo
             iRet = zpl_dll.PrinterDestroy(obj.printer);
         }
 
-        private void RFIDTEXT_RS()
+        private void RFIDTEXT_RS(object sender, EventArgs e)
         {
 
             int iRet;
@@ -282,7 +282,7 @@ namespace ZPLDemo
             iRet = zpl_dll.PrinterDestroy(obj.printer);
         }
 
-        private void RFIDTEXT_RW()
+        private void RFIDTEXT_RW(object sender, EventArgs e)
         {
             int iRet;
 
@@ -313,7 +313,7 @@ namespace ZPLDemo
             iRet = zpl_dll.PrinterDestroy(obj.printer);
 
         }
-        private void RFIDTEXT_RZ()
+        private void RFIDTEXT_RZ(object sender, EventArgs e)
         {
             int iRet;
             string str1 = "1234ABCD";
@@ -349,7 +349,7 @@ namespace ZPLDemo
             iRet = zpl_dll.PortClose(obj.printer);
             iRet = zpl_dll.PrinterDestroy(obj.printer);
         }
-        private void RFIDTEXT_RU()
+        private void RFIDTEXT_RU(object sender, EventArgs e)
         {
             int iRet;
             string str = "Serial Number: #H";
