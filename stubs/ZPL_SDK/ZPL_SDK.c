@@ -242,7 +242,7 @@ int ZPL_PrintImage(void *printer, int xPos, int yPos, const char *imgName)
     unsigned char *bmp;
     long size;
     long stride;
-    int width, height, bits, bytes, x, y, ret;
+    int width, height, bits, bytes, x, y;
     if (!p || !imgName) return E_INVALID_PARAMETER;
     if (!p->port) return E_PORT_NOT_OPEN;
     file = fopen(imgName, "rb");
@@ -265,19 +265,19 @@ int ZPL_PrintImage(void *printer, int xPos, int yPos, const char *imgName)
         free(bmp);
         return E_BAD_FILE;
     }
-    ret = send(p, "^FO%d,%d^GFA,%d,%d,%d,", xPos, yPos, bytes * abs(height), bytes * abs(height), bytes);
-    for (y = 0; y < abs(height) && ret == E_SUCCESS; y++) {
+    fprintf(p->port, "^FO%d,%d^GFA,%d,%d,%d,", xPos, yPos, bytes * abs(height), bytes * abs(height), bytes);
+    for (y = 0; y < abs(height); y++) {
         /* Rows are stored bottom up unless the height is negative. */
         const unsigned char *row = bmp + le32(bmp + 10) + stride * (height > 0 ? height - 1 - y : y);
         for (x = 0; x < width; x += 8) {
             int byte = 0, bit;
             for (bit = 0; bit < 8 && x + bit < width; bit++)
                 byte |= dark(bmp, row, bits, x + bit) << (7 - bit);
-            ret = send(p, "%02X", byte);
+            fprintf(p->port, "%02X", byte);
         }
     }
     free(bmp);
-    return ret == E_SUCCESS ? send(p, "^FS") : ret;
+    return send(p, "^FS");
 }
 
 int ZPL_SetDiagnosticsMode(void *printer, int isEnable) { return send(printer, isEnable ? "~JD" : "~JE"); }
@@ -369,8 +369,7 @@ int ZPL_GetPrinterStatus(void *printer, int *status)
 {
     char line[128];
     const char *paperOut, *pause;
-    int ret = status ? send(printer, "~HS") : E_INVALID_PARAMETER;
-    if (ret == E_SUCCESS) ret = read_line(printer, line);
+    int ret = status ? query(printer, "~HS", (unsigned char *)line) : E_INVALID_PARAMETER;
     if (ret != E_SUCCESS) return ret;
     paperOut = strchr(line, ',');
     pause = paperOut ? strchr(paperOut + 1, ',') : NULL;
