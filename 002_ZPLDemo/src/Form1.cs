@@ -34,6 +34,7 @@ namespace ZPLDemo
                 if ((zpl_dll.PortOpen(obj.printer, "USB")) != 0)
                 {
                     MessageBox.Show("Usb Device not found.please confirm the target printer is connected and power on.");
+                    iRet = zpl_dll.PrinterDestroy(obj.printer);
                     return;
                 }   
             }
@@ -143,6 +144,7 @@ namespace ZPLDemo
                 if ((zpl_dll.PortOpen(obj.printer, "USB") != 0))
                 {
                     MessageBox.Show("Usb Device not found.please confirm the target printer is connected and power on.");
+                    iRet = zpl_dll.PrinterDestroy(obj.printer);
                     return;
                 }
             }
@@ -174,6 +176,7 @@ namespace ZPLDemo
                 if ((zpl_dll.PortOpen(obj.printer, "USB")) != 0)
                 {
                     MessageBox.Show("Usb Device not found.please confirm the target printer is connected and power on.");
+                    iRet = zpl_dll.PrinterDestroy(obj.printer);
                     return;
                 }
             }
@@ -201,6 +204,7 @@ namespace ZPLDemo
                 if ((zpl_dll.PortOpen(obj.printer, "USB")) != 0)
                 {
                     MessageBox.Show("Usb Device not found.please confirm the target printer is connected and power on.");
+                    iRet = zpl_dll.PrinterDestroy(obj.printer);
                     return;
                 }
             }
@@ -238,6 +242,7 @@ namespace ZPLDemo
                 if ((zpl_dll.PortOpen(obj.printer, "USB")) != 0)
                 {
                     MessageBox.Show("Usb Device not found.please confirm the target printer is connected and power on.");
+                    iRet = zpl_dll.PrinterDestroy(obj.printer);
                     return;
                 }
             }
@@ -271,6 +276,7 @@ namespace ZPLDemo
                 if ((zpl_dll.PortOpen(obj.printer, "USB")) != 0)
                 {
                     MessageBox.Show("Usb Device not found.please confirm the target printer is connected and power on.");
+                    iRet = zpl_dll.PrinterDestroy(obj.printer);
                     return;
                 }
             }
@@ -301,6 +307,7 @@ namespace ZPLDemo
                 if ((zpl_dll.PortOpen(obj.printer, "USB")) != 0)
                 {
                     MessageBox.Show("Usb Device not found.please confirm the target printer is connected and power on.");
+                    iRet = zpl_dll.PrinterDestroy(obj.printer);
                     return;
                 }
 
@@ -334,6 +341,7 @@ namespace ZPLDemo
                 if ((zpl_dll.PortOpen(obj.printer, "USB")) != 0)
                 {
                     MessageBox.Show("Usb Device not found.please confirm the target printer is connected and power on.");
+                    iRet = zpl_dll.PrinterDestroy(obj.printer);
                     return;
                 }
             }
@@ -367,6 +375,7 @@ namespace ZPLDemo
                 if ((zpl_dll.PortOpen(obj.printer, "USB")) != 0)
                 {
                     MessageBox.Show("Usb Device not found.please confirm the target printer is connected and power on.");
+                    iRet = zpl_dll.PrinterDestroy(obj.printer);
                     return;
                 }
             }
