@@ -158,11 +158,11 @@ namespace ZPLDemo
              
         private void RFIDTEXT_HR(object sender, EventArgs e)
         {
-            string str = "start";
-            string str001 = "end";
-            string str002 = "B20";
-            string str003 = "F42";
-            char ch02 = 'M';
+            string startStr = "start";
+            string endStr = "end";
+            string startPosition = "B20";
+            string endPosition = "F42";
+            char model = 'M';
             int iRet;
             zpl_dll obj = new zpl_dll();
             iRet = zpl_dll.PrinterCreator(ref obj.printer, "HT300"); 
@@ -183,7 +183,7 @@ namespace ZPLDemo
 
             iRet = zpl_dll.ZPL_StartFormat(obj.printer);
             // The strings are passed as char arrays, not as strings.
-            iRet = zpl_dll.ZPL_RfidCorrectXpdnrPosition(obj.printer,str.ToCharArray(),str001.ToCharArray(),str002.ToCharArray(),str003.ToCharArray(),ch02);
+            iRet = zpl_dll.ZPL_RfidCorrectXpdnrPosition(obj.printer,startStr.ToCharArray(),endStr.ToCharArray(),startPosition.ToCharArray(),endPosition.ToCharArray(),model);
             iRet = zpl_dll.ZPL_EndFormat(obj.printer);
             iRet = zpl_dll.PortClose(obj.printer);
             iRet = zpl_dll.PrinterDestroy(obj.printer);
@@ -210,17 +210,17 @@ namespace ZPLDemo
             }
 
             // The six widths in ipSplit add up to 8+3+3+20+24+38 = 96, which is 0x0060, the value
-            // of ipDatstructIndex. Keep the two in step if a field width changes.
-            int ipDatstructIndex = 0x0060;
+            // of totalWidth. Keep the two in step if a field width changes.
+            int totalWidth = 0x0060;
             int[] ipSplit = { 0x08, 0x03,0x03,0x14,0x18,0x26};
 
             iRet = zpl_dll.ZPL_StartFormat(obj.printer);
             // The field count is passed as ipSplit.Length, so adding or removing a width needs no
             // separate count.
-            iRet = zpl_dll.ZPL_RfidDefineDataStruct(obj.printer, ipDatstructIndex, ipSplit, ipSplit.Length);
+            iRet = zpl_dll.ZPL_RfidDefineDataStruct(obj.printer, totalWidth, ipSplit, ipSplit.Length);
             // Six comma-separated values, one for each of the six fields defined just above.
-            string str1 ="48,1,6,770289,10001025,1";
-            iRet = zpl_dll.ZPL_RfidWrite(obj.printer, 'E', 0, 1, 'E', str1.ToCharArray());
+            string fieldValues ="48,1,6,770289,10001025,1";
+            iRet = zpl_dll.ZPL_RfidWrite(obj.printer, 'E', 0, 1, 'E', fieldValues.ToCharArray());
             iRet = zpl_dll.ZPL_EndFormat(obj.printer);
             iRet = zpl_dll.PortClose(obj.printer);
             iRet = zpl_dll.PrinterDestroy(obj.printer);
@@ -229,8 +229,7 @@ namespace ZPLDemo
         {
             int iRet;
             zpl_dll obj = new zpl_dll();
-            // Passed below as the retry count.
-            int intial = 2;
+            int retryCount = 2;
             iRet = zpl_dll.PrinterCreator(ref obj.printer, "HT300"); 
             if (iRet != 0)
             {
@@ -248,11 +247,11 @@ namespace ZPLDemo
             }
 
             iRet = zpl_dll.ZPL_StartFormat(obj.printer);
-            iRet = zpl_dll.ZPL_RfidRetryCount(obj.printer, intial);
-            string str1 ="1234";
+            iRet = zpl_dll.ZPL_RfidRetryCount(obj.printer, retryCount);
+            string tagData ="1234";
             // Written with 'H' as the first argument, whereas the data-structure write in
             // RFIDTEXT_RB uses 'E'.
-            iRet = zpl_dll.ZPL_RfidWrite(obj.printer, 'H', 0, 1, 'E', str1.ToCharArray());
+            iRet = zpl_dll.ZPL_RfidWrite(obj.printer, 'H', 0, 1, 'E', tagData.ToCharArray());
             iRet = zpl_dll.ZPL_EndFormat(obj.printer);
             iRet = zpl_dll.PortClose(obj.printer);
             iRet = zpl_dll.PrinterDestroy(obj.printer);
@@ -263,8 +262,8 @@ namespace ZPLDemo
 
             int iRet;
             zpl_dll obj = new zpl_dll();
-            int intial = 2;
-            int Initial = 80;
+            int tagNum = 2;
+            int errorAct = 80;
             iRet = zpl_dll.PrinterCreator(ref obj.printer, "HT300"); 
             if (iRet != 0)
             {
@@ -282,7 +281,7 @@ namespace ZPLDemo
             }
 
             iRet = zpl_dll.ZPL_StartFormat(obj.printer);
-            iRet = zpl_dll.ZPL_RfidSetParameters(obj.printer, intial, Initial);
+            iRet = zpl_dll.ZPL_RfidSetParameters(obj.printer, tagNum, errorAct);
             iRet = zpl_dll.ZPL_EndFormat(obj.printer);
             iRet = zpl_dll.PortClose(obj.printer);
             iRet = zpl_dll.PrinterDestroy(obj.printer);
@@ -292,9 +291,9 @@ namespace ZPLDemo
         {
             int iRet;
 
-            int iPower = 72;
-            int iDwell = 72;
-            int iNumber = 1;
+            int readPower = 72;
+            int writePower = 72;
+            int antennaType = 1;
             zpl_dll obj = new zpl_dll();
             iRet = zpl_dll.PrinterCreator(ref obj.printer,"HT300"); 
             if (iRet != 0)
@@ -314,7 +313,7 @@ namespace ZPLDemo
             }
 
             // Sent outside any ZPL_StartFormat/ZPL_EndFormat pair, unlike the other RFID routines.
-            iRet = zpl_dll.ZPL_RfidSetPowerLevel(obj.printer,iPower,iDwell,iNumber);
+            iRet = zpl_dll.ZPL_RfidSetPowerLevel(obj.printer,readPower,writePower,antennaType);
 
             iRet = zpl_dll.PortClose(obj.printer);
             iRet = zpl_dll.PrinterDestroy(obj.printer);
@@ -323,11 +322,11 @@ namespace ZPLDemo
         private void RFIDTEXT_RZ(object sender, EventArgs e)
         {
             int iRet;
-            string str1 = "1234ABCD";
+            string password = "1234ABCD";
             // 24 characters, the same length as the data written here and then locked below.
-            string str2 = "112233445566778899001122";
-            int i = 69;
-            char ch02 = 'L';
+            string tagData = "112233445566778899001122";
+            int memoryBlock = 69;
+            char lockType = 'L';
 
             zpl_dll obj = new zpl_dll();
             iRet = zpl_dll.PrinterCreator(ref obj.printer, "HT300"); 
@@ -347,11 +346,11 @@ namespace ZPLDemo
             }
 
             iRet = zpl_dll.ZPL_StartFormat(obj.printer);
-            iRet = zpl_dll.ZPL_RfidWrite(obj.printer, 'H', 0, 1, 'E', str2.ToCharArray());
+            iRet = zpl_dll.ZPL_RfidWrite(obj.printer, 'H', 0, 1, 'E', tagData.ToCharArray());
 
             // Comes after the write in the same format, so the data is written before the lock
             // settings follow.
-            iRet = zpl_dll.ZPL_RfidSetLockTagAndPassword(obj.printer, str1.ToCharArray(), i, ch02);
+            iRet = zpl_dll.ZPL_RfidSetLockTagAndPassword(obj.printer, password.ToCharArray(), memoryBlock, lockType);
             iRet = zpl_dll.ZPL_EndFormat(obj.printer);
 
             iRet = zpl_dll.PortClose(obj.printer);
@@ -360,8 +359,8 @@ namespace ZPLDemo
         private void RFIDTEXT_RU(object sender, EventArgs e)
         {
             int iRet;
-            string str = "Serial Number: #H";
-            string str1 = "12#H";
+            string labelText = "Serial Number: #H";
+            string tagData = "12#H";
            
             zpl_dll obj = new zpl_dll();
             iRet = zpl_dll.PrinterCreator(ref obj.printer, "HT300"); 
@@ -383,8 +382,8 @@ namespace ZPLDemo
             iRet = zpl_dll.ZPL_StartFormat(obj.printer);
             // Issued before the text and the write that use "#H" in their strings.
             iRet = zpl_dll.ZPL_RfidReadChipSerialization(obj.printer);
-            iRet = zpl_dll.ZPL_ScalableFontText(obj.printer, 10, 10, '0',78,50, 50, str.ToCharArray());
-            iRet = zpl_dll.ZPL_RfidWrite(obj.printer, 'H', 0, 1, 'E', str1.ToCharArray());
+            iRet = zpl_dll.ZPL_ScalableFontText(obj.printer, 10, 10, '0',78,50, 50, labelText.ToCharArray());
+            iRet = zpl_dll.ZPL_RfidWrite(obj.printer, 'H', 0, 1, 'E', tagData.ToCharArray());
             iRet = zpl_dll.ZPL_EndFormat(obj.printer);
             
             iRet = zpl_dll.PortClose(obj.printer);
