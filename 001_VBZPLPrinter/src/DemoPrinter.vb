@@ -347,8 +347,7 @@ Public Class DemoPrinter
     ''' preadedNum.
     ''' </summary>
     Public Function DemoDirectIO(writeData As Byte(), writeNum As IntPtr, readData As Byte(), readNum As IntPtr, ByRef preadedNum As IntPtr) As Integer
-        Dim ret As Integer = DirectIO(printer, writeData, writeNum, readData, readNum, preadedNum)
-        Return ret
+        Return DirectIO(printer, writeData, writeNum, readData, readNum, preadedNum)
     End Function
 
     Public Function DemoStartFormat() As Integer
